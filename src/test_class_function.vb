@@ -190,7 +190,7 @@ Public Class test_class_function
     End Sub
 
     Public Function XDataLoad(ByVal blocksize As Integer, ByVal window As Integer, ByVal channel As Integer, _
-                    ByVal invert As Boolean) As Double
+                    ByVal invert As Boolean) As Double()
         Dim Crdr As Integer = 0
         Dim Data(0 To blocksize) As Double
         For Crdr = 0 To blocksize - 1
@@ -200,7 +200,7 @@ Public Class test_class_function
             End If
 
         Next Crdr
-        Return Data(blocksize)
+        Return Data
 
     End Function
 
