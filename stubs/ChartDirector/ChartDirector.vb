@@ -15,7 +15,7 @@ End Class
 Public Class Axis
     Friend Title As String
     Friend Labels() As String
-    Friend LabelStep As Integer = 1
+    Friend LabelStep As Integer
     Friend ScaleSet As Boolean
     Friend Lower, Upper As Double
     Friend ScaleLabels() As String
@@ -46,7 +46,7 @@ Public Class XYChart
     Private mTitle, mTitleFont As String
     Private mTitleSize As Single
     Private mTitleColour As Integer
-    Private mData() As Double = New Double() {}
+    Private mData() As Double
     Private mXAxis As New Axis()
     Private mYAxis As New Axis()
 
@@ -123,7 +123,6 @@ Public Class XYChart
                 lower = Math.Min(lower, mData(i))
                 upper = Math.Max(upper, mData(i))
             Next i
-            If mData.Length = 0 Then lower = 0
             If upper <= lower Then upper = lower + 1
             ReDim ylabels(4)
             For i = 0 To 4
