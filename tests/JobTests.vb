@@ -174,8 +174,9 @@ Public Class JobTests
 
     <Fact>
     Public Sub GenerateJpeg_WithTheDialogsCancelled_WritesAMV4000chart()
-        Dim before As String = Environment.CurrentDirectory
-        Environment.CurrentDirectory = mFolder
+        ' The chart goes to the current directory, left as it is: Mono's file dialogs remember the
+        ' folder they open in, and hang in a later test if it has been deleted
+        Dim chart As String = Path.GetFullPath("AMV4000chart.jpg")
         Try
             Using form As test_class_function = Shown(New test_class_function())
                 OpenRun(form, RunWriter.WriteRun(mFolder, "run1"))
@@ -183,9 +184,11 @@ Public Class JobTests
                     form.butGraphImage.PerformClick()
                 End Using
             End Using
-            Assert.Equal(450, Image.FromFile(Path.Combine(mFolder, "AMV4000chart.jpg")).Width)
+            Using img As Image = Image.FromFile(chart)
+                Assert.Equal(450, img.Width)
+            End Using
         Finally
-            Environment.CurrentDirectory = before
+            System.IO.File.Delete(chart)
         End Try
     End Sub
 
