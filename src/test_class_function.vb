@@ -28,8 +28,8 @@ Public Class test_class_function
         ' with SamplePeriod 0.5 gives 0 to 499.
         txtXAxisMax.Text = CInt(AMVdata.BlockSize * AMVdata.SamplePeriod) - 1
 
-        Dim TransCurrent(0 To AMVdata.BlockSize) As Double
-        Dim TransVoltage(0 To AMVdata.BlockSize) As Double
+        Dim TransCurrent(0 To AMVdata.BlockSize - 1) As Double
+        Dim TransVoltage(0 To AMVdata.BlockSize - 1) As Double
         Dim Crdr As Integer
         For Crdr = 0 To AMVdata.BlockSize - 1
             TransVoltage(Crdr) = AMVdata.TransdataBuffers(CInt(numupdn_WindowNo.Value), 0, Crdr)
@@ -71,8 +71,8 @@ Public Class test_class_function
             numupdn_WindowNo.Value = numupdn_WindowNo.Value - 1
         End If
 
-        Dim DataCurrent(0 To AMVdata.BlockSize) As Double
-        Dim DataVoltage(0 To AMVdata.BlockSize) As Double
+        Dim DataCurrent(0 To AMVdata.BlockSize - 1) As Double
+        Dim DataVoltage(0 To AMVdata.BlockSize - 1) As Double
         Dim Crdr As Integer
 
         For Crdr = 0 To AMVdata.BlockSize - 1
@@ -192,7 +192,7 @@ Public Class test_class_function
     Public Function XDataLoad(ByVal blocksize As Integer, ByVal window As Integer, ByVal channel As Integer, _
                     ByVal invert As Boolean) As Double()
         Dim Crdr As Integer = 0
-        Dim Data(0 To blocksize) As Double
+        Dim Data(0 To blocksize - 1) As Double
         For Crdr = 0 To blocksize - 1
             Data(Crdr) = AMVdata.TransdataBuffers(window, channel, Crdr)
             If invert Then

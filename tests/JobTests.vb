@@ -67,9 +67,9 @@ Public Class JobTests
         Assert.Equal(Png(expected(1)), Png(form.BlockChart2.Image))
     End Sub
 
-    ' The whole window is drawn: samples 0 to BlockSize (the last one past the block), ten labels
+    ' The whole window is drawn: samples 0 to BlockSize - 1, ten labels
     Private Shared Function WindowCharts(ByVal window As Integer) As Image()
-        Return Charts(Samples(window, 0, 0, 41), Samples(window, 1, 0, 41), 40, 4)
+        Return Charts(Samples(window, 0, 0, 40), Samples(window, 1, 0, 40), 40, 4)
     End Function
 
     <Fact>
@@ -229,8 +229,8 @@ Public Class JobTests
     Public Sub XDataLoad_ReturnsTheWindowsChannelSamples()
         Using form As test_class_function = Shown(New test_class_function())
             OpenRun(form, RunWriter.WriteRun(mFolder, "run1"))
-            Assert.Equal(Samples(2, 1, 0, 41, -1), form.XDataLoad(40, 2, 1, True))
-            Assert.Equal(Samples(3, 0, 0, 41), form.XDataLoad(40, 3, 0, False))
+            Assert.Equal(Samples(2, 1, 0, 40, -1), form.XDataLoad(40, 2, 1, True))
+            Assert.Equal(Samples(3, 0, 0, 40), form.XDataLoad(40, 3, 0, False))
         End Using
     End Sub
 
