@@ -210,8 +210,8 @@ Public Class test_class_function
         YI_AxisMax = YI_AxisMax / AMVdata.SamplePeriod
         YI_AxisMin = YI_AxisMin / AMVdata.SamplePeriod
 
-        Dim TransCurrent(0 To YI_AxisMin - YI_AxisMax) As Double
-        Dim TransVoltage(0 To YI_AxisMin - YI_AxisMax) As Double
+        Dim TransCurrent(0 To YI_AxisMin - YI_AxisMax - 1) As Double
+        Dim TransVoltage(0 To YI_AxisMin - YI_AxisMax - 1) As Double
         Dim Crdr As Integer
 
         ' These loops stop one short of the range used by butUpdate_Click, so the saved image has

@@ -165,8 +165,8 @@ Public Class JobTests
                 form.butGraphImage.PerformClick()
                 Assert.Equal(New String() {"Output file for the Voltage chart", "Output file for the Current chart"}, answers.Titles.ToArray())
             End Using
-            ' Samples 0 to 19 are saved; the last of the 21 points stays 0
-            Dim expected() As Image = Charts(Samples(1, 0, 0, 20).Concat({0.0}).ToArray(), Samples(1, 1, 0, 20, -1).Concat({0.0}).ToArray(), 20, 2, 0, 0, -200, 100)
+            ' Samples 0 to 19 are saved
+            Dim expected() As Image = Charts(Samples(1, 0, 0, 20), Samples(1, 1, 0, 20, -1), 20, 2, 0, 0, -200, 100)
             Assert.Equal(Png(expected(0), ImageFormat.Jpeg), System.IO.File.ReadAllBytes(voltage))
             Assert.Equal(Png(expected(1), ImageFormat.Jpeg), System.IO.File.ReadAllBytes(current))
         End Using
