@@ -106,6 +106,10 @@ Public Class test_class_function
         ' Integer assignment rounds, and CInt above throws if either box holds non-numeric text.
         YI_AxisMax = YI_AxisMax / AMVdata.SamplePeriod
         YI_AxisMin = YI_AxisMin / AMVdata.SamplePeriod
+        If YI_AxisMax > YI_AxisMin Then
+            MsgBox("X axis minimum can not be larger than the X axis maximum")
+            Exit Sub
+        End If
 
         Dim TransCurrent(0 To YI_AxisMin - YI_AxisMax) As Double
         Dim TransVoltage(0 To YI_AxisMin - YI_AxisMax) As Double
@@ -209,6 +213,10 @@ Public Class test_class_function
         Dim YI_AxisMin As Integer = CInt(txtXAxisMax.Text)
         YI_AxisMax = YI_AxisMax / AMVdata.SamplePeriod
         YI_AxisMin = YI_AxisMin / AMVdata.SamplePeriod
+        If YI_AxisMax > YI_AxisMin Then
+            MsgBox("X axis minimum can not be larger than the X axis maximum")
+            Exit Sub
+        End If
 
         Dim TransCurrent(0 To YI_AxisMin - YI_AxisMax - 1) As Double
         Dim TransVoltage(0 To YI_AxisMin - YI_AxisMax - 1) As Double

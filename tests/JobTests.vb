@@ -147,7 +147,16 @@ Public Class JobTests
             form.chkbxInvertV.Checked = True
             form.butUpdate.PerformClick()
             ' 5 to 12 ms are samples 10 to 24
-            AssertCharts(form, Charts(Samples(2, 0, 10, 15, -1), Samples(2, 1, 10, 15), 15, 1, -40, 40, -300, 100))
+            Dim expected() As Image = Charts(Samples(2, 0, 10, 15, -1), Samples(2, 1, 10, 15), 15, 1, -40, 40, -300, 100)
+            AssertCharts(form, expected)
+            ' A minimum above the maximum is refused and the charts stay
+            form.txtXAxisMin.Text = "12"
+            form.txtXAxisMax.Text = "5"
+            Using answers As New DialogAnswerer(form)
+                form.butUpdate.PerformClick()
+                Assert.Equal(New String() {"X axis minimum can not be larger than the X axis maximum"}, answers.Messages.ToArray())
+            End Using
+            AssertCharts(form, expected)
         End Using
     End Sub
 
@@ -160,6 +169,14 @@ Public Class JobTests
             form.TxtBxYIAxisMin.Text = "-200"
             form.TxtBxYIAxisMax.Text = "100"
             form.chkbxInvertI.Checked = True
+            ' A minimum above the maximum is refused before any dialog
+            form.txtXAxisMin.Text = "11"
+            Using answers As New DialogAnswerer(form)
+                form.butGraphImage.PerformClick()
+                Assert.Equal(New String() {"X axis minimum can not be larger than the X axis maximum"}, answers.Messages.ToArray())
+                Assert.Empty(answers.Titles)
+            End Using
+            form.txtXAxisMin.Text = "0"
             Dim voltage As String = Path.Combine(mFolder, "v.jpg"), current As String = Path.Combine(mFolder, "i.jpg")
             Using answers As New DialogAnswerer(form, voltage, current)
                 form.butGraphImage.PerformClick()
