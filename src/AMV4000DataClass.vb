@@ -597,6 +597,7 @@ Public Class AMV4000DataClass
         Dim i As Integer
         Dim mystring As String
         Dim mylen, vversion, dinumber As Integer
+        Try
         With Me
 
             ' Read file header
@@ -685,8 +686,10 @@ Public Class AMV4000DataClass
         End With
 
 
+        Finally
         astr.Close()
         fstr.Close()
+        End Try
         ReadAMV4000config = 0
     End Function
 
