@@ -603,8 +603,10 @@ Public Class AMV4000DataClass
             ' Read file header
 
             idtfile = RTrim(astr.ReadString)
-            If (StrComp(idtfile, "AMV4000 RUN FILE") <> 0) Then _
+            If (StrComp(idtfile, "AMV4000 RUN FILE") <> 0) Then
                MessageBox.Show("  FILE READ ERROR 06  ", " CANNOT LOAD FILE ! ", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly, False)
+               Exit Function
+            End If
 
             adsnum = astr.ReadInt64
             SerialNum = astr.ReadString

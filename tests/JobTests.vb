@@ -104,10 +104,13 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub OpenRun_WithoutNameOrWithMissingOrDamagedTransient_DrawsNothing()
+    Public Sub OpenRun_WithoutNameOrNotARunOrWithMissingOrDamagedTransient_DrawsNothing()
         Using form As test_class_function = Shown(New test_class_function())
             Dim before() As Byte = Png(form.blockgraph.Image)
             Assert.Empty(OpenRun(form, ""))
+            Dim notRun As String = Path.Combine(mFolder, "notes.amvinf")
+            System.IO.File.WriteAllText(notRun, New String("x"c, 200))
+            Assert.Equal(New String() {"  FILE READ ERROR 06  ", "Standard file not prestent", "Transient file not present"}, OpenRun(form, notRun).ToArray())
             Assert.Equal(New String() {"Transient file not present"}, OpenRun(form, RunWriter.WriteRun(mFolder, "notrans", -1)).ToArray())
             Dim damaged As List(Of String) = OpenRun(form, RunWriter.WriteRun(mFolder, "damaged", 2))
             Assert.StartsWith("ERROR 19 - TRANSIENT FILE DAMAGED !", Assert.Single(damaged))
