@@ -857,6 +857,8 @@ Public Class AMV4000DataClass
             mylen = Len(mystring)
             If mylen <> 110 Then
                 MessageBox.Show("  FILE READ ERROR 02  ", " CANNOT LOAD STANDARD FILE ! ", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly, False)
+                astr.Close()
+                fstr.Close()
             Else
 
                 ArcCount = astr.ReadInt32
