@@ -187,9 +187,9 @@ Public Class test_class_function
         ' Each file name is derived from the previous one, so the order matters: for example,
         ' run1.amvinf becomes run1.amvstd and then run1.amvtrans. Replace changes every occurrence
         ' in the path, not just the extension.
-        FileName = FileName.Replace(".amvinf", ".amvstd")
+        FileName = Replace(FileName, ".amvinf", ".amvstd", Compare:=CompareMethod.Text)
         AMVdata.ReadAMV4000Standard(FileName)
-        FileName = FileName.Replace(".amvstd", ".amvtrans")
+        FileName = Replace(FileName, ".amvstd", ".amvtrans", Compare:=CompareMethod.Text)
         AMVdata.ReadAMV4000Transient(FileName)
     End Sub
 

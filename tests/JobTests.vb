@@ -87,7 +87,9 @@ Public Class JobTests
 
     <Fact>
     Public Sub OpenRun_ChosenInTheDialog_ShowsPassInformationAndWindowOne()
-        Dim file As String = RunWriter.WriteRun(mFolder, "run1")
+        ' The .amvinf chosen has its extension in capitals; the .amvstd and .amvtrans are found all the same
+        Dim file As String = Path.ChangeExtension(RunWriter.WriteRun(mFolder, "run1"), ".AMVINF")
+        System.IO.File.Move(Path.ChangeExtension(file, ".amvinf"), file)
         Using form As test_class_function = Shown(New test_class_function()), answers As New DialogAnswerer(form, file)
             form.FileSearch.PerformClick()
             Assert.Equal(New String() {"Input file location"}, answers.Titles.ToArray())
