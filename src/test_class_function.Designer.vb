@@ -433,6 +433,7 @@ Partial Class test_class_function
         '
         'butGraphImage
         '
+        Me.butGraphImage.Enabled = False
         Me.butGraphImage.Location = New System.Drawing.Point(839, 569)
         Me.butGraphImage.Name = "butGraphImage"
         Me.butGraphImage.Size = New System.Drawing.Size(91, 22)

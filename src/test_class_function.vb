@@ -51,6 +51,7 @@ Public Class test_class_function
 
         numupdn_WindowNo.Enabled = True
         graphdata.Enabled = True
+        butGraphImage.Enabled = True
     End Sub
 
 

@@ -82,6 +82,7 @@ Public Class JobTests
             Assert.NotNull(form.BlockChart2.Image)
             Assert.False(form.numupdn_WindowNo.Enabled)
             Assert.False(form.graphdata.Enabled)
+            Assert.False(form.butGraphImage.Enabled)
         End Using
     End Sub
 
@@ -102,6 +103,7 @@ Public Class JobTests
             AssertCharts(form, WindowCharts(1))
             Assert.True(form.numupdn_WindowNo.Enabled)
             Assert.True(form.graphdata.Enabled)
+            Assert.True(form.butGraphImage.Enabled)
         End Using
     End Sub
 
