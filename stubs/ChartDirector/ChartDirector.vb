@@ -123,6 +123,8 @@ Public Class XYChart
                 lower = Math.Min(lower, mData(i))
                 upper = Math.Max(upper, mData(i))
             Next i
+            ' With no data the scale runs from 0 to 1
+            If mData.Length = 0 Then lower = 0
             If upper <= lower Then upper = lower + 1
             ReDim ylabels(4)
             For i = 0 To 4
