@@ -689,8 +689,8 @@ Public Class AMV4000DataClass
 
 
         Finally
-        astr.Close()
-        fstr.Close()
+            astr.Close()
+            fstr.Close()
         End Try
         ReadAMV4000config = 0
     End Function
