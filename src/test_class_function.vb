@@ -99,48 +99,48 @@ Public Class test_class_function
     End Sub
 
     Private Sub butUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butUpdate.Click
-        Dim YI_AxisMax As Integer = CInt(txtXAxisMin.Text)
-        Dim YI_AxisMin As Integer = CInt(txtXAxisMax.Text)
-        ' The X axis boxes are in time units and are divided by SamplePeriod to get sample
-        ' indices, so YI_AxisMax ends up as the first sample and YI_AxisMin as the last. For
-        ' example, with SamplePeriod 0.5, a range of 10 to 499 becomes samples 20 to 998. The
-        ' Integer assignment rounds, and CInt above throws if either box holds non-numeric text.
-        YI_AxisMax = YI_AxisMax / AMVdata.SamplePeriod
-        YI_AxisMin = YI_AxisMin / AMVdata.SamplePeriod
-        If YI_AxisMax > YI_AxisMin Then
+        Dim XAxisMin As Integer = CInt(txtXAxisMin.Text)
+        Dim XAxisMax As Integer = CInt(txtXAxisMax.Text)
+        ' The X axis boxes are in time units and are divided by SamplePeriod to get the first
+        ' and last sample indices. For example, with SamplePeriod 0.5, a range of 10 to 499
+        ' becomes samples 20 to 998. The Integer assignment rounds, and CInt above throws if
+        ' either box holds non-numeric text.
+        XAxisMin = XAxisMin / AMVdata.SamplePeriod
+        XAxisMax = XAxisMax / AMVdata.SamplePeriod
+        If XAxisMin > XAxisMax Then
             MsgBox("X axis minimum can not be larger than the X axis maximum")
             Exit Sub
         End If
 
-        Dim TransCurrent(0 To YI_AxisMin - YI_AxisMax) As Double
-        Dim TransVoltage(0 To YI_AxisMin - YI_AxisMax) As Double
+        Dim TransCurrent(0 To XAxisMax - XAxisMin) As Double
+        Dim TransVoltage(0 To XAxisMax - XAxisMin) As Double
         Dim Crdr As Integer
 
         ' The loop is inclusive at both ends, so it plots end - start + 1 samples (979 in the
         ' example above). The start index is added to read from inside the selected window,
         ' channel 0 for voltage and 1 for current.
-        For Crdr = 0 To YI_AxisMin - YI_AxisMax
-            TransVoltage(Crdr) = AMVdata.TransdataBuffers(CInt(numupdn_WindowNo.Value), 0, Crdr + YI_AxisMax)
+        For Crdr = 0 To XAxisMax - XAxisMin
+            TransVoltage(Crdr) = AMVdata.TransdataBuffers(CInt(numupdn_WindowNo.Value), 0, Crdr + XAxisMin)
             If chkbxInvertV.Checked Then
                 TransVoltage(Crdr) = -TransVoltage(Crdr)
             End If
         Next Crdr
 
-        For Crdr = 0 To YI_AxisMin - YI_AxisMax
-            TransCurrent(Crdr) = AMVdata.TransdataBuffers(CInt(numupdn_WindowNo.Value), 1, Crdr + YI_AxisMax)
+        For Crdr = 0 To XAxisMax - XAxisMin
+            TransCurrent(Crdr) = AMVdata.TransdataBuffers(CInt(numupdn_WindowNo.Value), 1, Crdr + XAxisMin)
             If chkbxInvertI.Checked Then
                 TransCurrent(Crdr) = -TransCurrent(Crdr)
             End If
         Next Crdr
 
-        Dim XTickLabeltime(0 To YI_AxisMin - YI_AxisMax) As String
-        For Crdr = 0 To YI_AxisMin - YI_AxisMax
+        Dim XTickLabeltime(0 To XAxisMax - XAxisMin) As String
+        For Crdr = 0 To XAxisMax - XAxisMin
             ' Tick labels count from 0 at the first plotted sample, not from the X axis minimum.
             XTickLabeltime(Crdr) = Crdr * AMVdata.SamplePeriod
         Next Crdr
 
         '   !! - Set to display xAxis number a 10
-        Dim XTickSeperation As Integer = (YI_AxisMin - YI_AxisMax) / 10
+        Dim XTickSeperation As Integer = (XAxisMax - XAxisMin) / 10
 
         AMVdata.TwoGraphDisplay(TransVoltage, TransCurrent, blockgraph, BlockChart2, XTickLabeltime, XTickSeperation, CInt(TxtBxYVAxisMin.Text), CInt(TxtBxYVAxisMax.Text) _
                 , CInt(TxtBxYIAxisMin.Text), CInt(TxtBxYIAxisMax.Text), CInt(txtXAxisMin.Text), CInt(txtXAxisMax.Text))
@@ -210,42 +210,42 @@ Public Class test_class_function
     End Function
 
     Private Sub butGraphImage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butGraphImage.Click
-        Dim YI_AxisMax As Integer = CInt(txtXAxisMin.Text)
-        Dim YI_AxisMin As Integer = CInt(txtXAxisMax.Text)
-        YI_AxisMax = YI_AxisMax / AMVdata.SamplePeriod
-        YI_AxisMin = YI_AxisMin / AMVdata.SamplePeriod
-        If YI_AxisMax > YI_AxisMin Then
+        Dim XAxisMin As Integer = CInt(txtXAxisMin.Text)
+        Dim XAxisMax As Integer = CInt(txtXAxisMax.Text)
+        XAxisMin = XAxisMin / AMVdata.SamplePeriod
+        XAxisMax = XAxisMax / AMVdata.SamplePeriod
+        If XAxisMin > XAxisMax Then
             MsgBox("X axis minimum can not be larger than the X axis maximum")
             Exit Sub
         End If
 
-        Dim TransCurrent(0 To YI_AxisMin - YI_AxisMax - 1) As Double
-        Dim TransVoltage(0 To YI_AxisMin - YI_AxisMax - 1) As Double
+        Dim TransCurrent(0 To XAxisMax - XAxisMin - 1) As Double
+        Dim TransVoltage(0 To XAxisMax - XAxisMin - 1) As Double
         Dim Crdr As Integer
 
         ' These loops stop one short of the range used by butUpdate_Click, so the saved image has
         ' one sample fewer than the on-screen chart.
-        For Crdr = 0 To YI_AxisMin - YI_AxisMax - 1
-            TransVoltage(Crdr) = AMVdata.TransdataBuffers(CInt(numupdn_WindowNo.Value), 0, Crdr + YI_AxisMax)
+        For Crdr = 0 To XAxisMax - XAxisMin - 1
+            TransVoltage(Crdr) = AMVdata.TransdataBuffers(CInt(numupdn_WindowNo.Value), 0, Crdr + XAxisMin)
             If chkbxInvertV.Checked Then
                 TransVoltage(Crdr) = -TransVoltage(Crdr)
             End If
         Next Crdr
 
-        For Crdr = 0 To YI_AxisMin - YI_AxisMax - 1
-            TransCurrent(Crdr) = AMVdata.TransdataBuffers(CInt(numupdn_WindowNo.Value), 1, Crdr + YI_AxisMax)
+        For Crdr = 0 To XAxisMax - XAxisMin - 1
+            TransCurrent(Crdr) = AMVdata.TransdataBuffers(CInt(numupdn_WindowNo.Value), 1, Crdr + XAxisMin)
             If chkbxInvertI.Checked Then
                 TransCurrent(Crdr) = -TransCurrent(Crdr)
             End If
         Next Crdr
 
-        Dim XTickLabeltime(0 To YI_AxisMin - YI_AxisMax - 1) As String
-        For Crdr = 0 To YI_AxisMin - YI_AxisMax - 1
+        Dim XTickLabeltime(0 To XAxisMax - XAxisMin - 1) As String
+        For Crdr = 0 To XAxisMax - XAxisMin - 1
             XTickLabeltime(Crdr) = Crdr * AMVdata.SamplePeriod
         Next Crdr
 
         '   !! - Set to display xAxis number every 10
-        Dim XTickSeperation As Integer = (YI_AxisMin - YI_AxisMax) / 10
+        Dim XTickSeperation As Integer = (XAxisMax - XAxisMin) / 10
 
         AMVdata.TwoGraphPrint(TransVoltage, TransCurrent, blockgraph, BlockChart2, XTickLabeltime, XTickSeperation, CInt(TxtBxYVAxisMin.Text), CInt(TxtBxYVAxisMax.Text) _
                 , CInt(TxtBxYIAxisMin.Text), CInt(TxtBxYIAxisMax.Text), CInt(txtXAxisMin.Text), CInt(txtXAxisMax.Text))
