@@ -261,14 +261,14 @@ Public Class test_class_function
         End If
         ' Assigning the text to an Integer rounds decimals, so "2.5" is checked as 2. Both limits
         ' are inclusive, from -100 to 100 V.
-        Dim XaxisValue As Integer = TxtBxYVAxisMin.Text
-        If XaxisValue < -100 Then
+        Dim YaxisValue As Integer = TxtBxYVAxisMin.Text
+        If YaxisValue < -100 Then
             MsgBox("Y Axis must be greater than -100 V")
             TxtBxYVAxisMin.Focus()
             Exit Sub
         End If
 
-        If XaxisValue > 100 Then
+        If YaxisValue > 100 Then
             MsgBox("Y axis can only be 100 V as a maximum")
             TxtBxYVAxisMin.Focus()
             Exit Sub
@@ -282,14 +282,14 @@ Public Class test_class_function
             TxtBxYVAxisMax.Focus()
             Exit Sub
         End If
-        Dim XaxisValue As Integer = TxtBxYVAxisMax.Text
-        If XaxisValue < -100 Then
+        Dim YaxisValue As Integer = TxtBxYVAxisMax.Text
+        If YaxisValue < -100 Then
             MsgBox("Y Axis must be greater than -100 V")
             TxtBxYVAxisMax.Focus()
             Exit Sub
         End If
 
-        If XaxisValue > 100 Then
+        If YaxisValue > 100 Then
             MsgBox("Y axis can only be 100 V as a maximum")
             TxtBxYVAxisMax.Focus()
             Exit Sub
@@ -305,14 +305,14 @@ Public Class test_class_function
         End If
         ' The current limits are inclusive, from -1000 to 1000 A, and work the same way as the
         ' voltage checks.
-        Dim XaxisValue As Integer = TxtBxYIAxisMin.Text
-        If XaxisValue < -1000 Then
+        Dim YaxisValue As Integer = TxtBxYIAxisMin.Text
+        If YaxisValue < -1000 Then
             MsgBox("Y Axis must be greater than -1000 A")
             TxtBxYIAxisMin.Focus()
             Exit Sub
         End If
 
-        If XaxisValue > 1000 Then
+        If YaxisValue > 1000 Then
             MsgBox("Y axis can only be 1000 A as a maximum")
             TxtBxYIAxisMin.Focus()
             Exit Sub
@@ -325,14 +325,14 @@ Public Class test_class_function
             TxtBxYIAxisMax.Focus()
             Exit Sub
         End If
-        Dim XaxisValue As Integer = TxtBxYIAxisMax.Text
-        If XaxisValue < -1000 Then
+        Dim YaxisValue As Integer = TxtBxYIAxisMax.Text
+        If YaxisValue < -1000 Then
             MsgBox("Y Axis must be greater than -1000 A")
             TxtBxYIAxisMax.Focus()
             Exit Sub
         End If
 
-        If XaxisValue > 1000 Then
+        If YaxisValue > 1000 Then
             MsgBox("Y axis can only be 1000 A as a maximum")
             TxtBxYIAxisMax.Focus()
             Exit Sub
