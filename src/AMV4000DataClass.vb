@@ -46,7 +46,7 @@ Public Class AMV4000DataClass
     Public MeanArcPkLevel(2, 2), MeanArcBkLevel(2, 2), MeanArcPkTime(2, 2), MeanArcBkTime(2, 2) As Single
     Public MeanPkLevel(2, 2), MeanBkLevel(2, 2), MeanPkTime(2, 2), MeanBKTime(2, 2) As Single
     Private mRedFailureAll, mOrangeFailuresAll As Integer
-    Private mKawalof As Long
+    Private mConfigFileLength As Long
     Public MeanProc(8), RMSProc(8), PKLevelProc(8), BKLevelProc(8), PKTimeProc(8), BKTimeProc(8) As Single
 
     Public KeepDataArc(2) As String
@@ -573,14 +573,14 @@ Public Class AMV4000DataClass
 
     End Property
 
-    Public Property Kawalof() As Long
+    Public Property ConfigFileLength() As Long
 
         Get
-            Kawalof = mKawalof
+            ConfigFileLength = mConfigFileLength
         End Get
 
         Set(ByVal value As Long)
-            mKawalof = value
+            mConfigFileLength = value
         End Set
 
     End Property
@@ -589,7 +589,7 @@ Public Class AMV4000DataClass
         Dim idtfile As String
         Dim fileinfo As New FileInfo(fpath)
 
-        Kawalof = fileinfo.Length
+        ConfigFileLength = fileinfo.Length
 
         ' Setup file structures
         Dim fstr As New FileStream(fpath, FileMode.Open)
@@ -1219,7 +1219,7 @@ Public Class AMV4000DataClass
 
                         ' Check file size matches with assumed record length - ie file not corrupt !
 
-                        Realsize2 = Kawalof + myReclen * 4 * NumberChannels * BlockSize
+                        Realsize2 = ConfigFileLength + myReclen * 4 * NumberChannels * BlockSize
                         dfile = New FileInfo(fpath)
 
                         Realsize1 = dfile.Length
