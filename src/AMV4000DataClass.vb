@@ -803,10 +803,10 @@ Public Class AMV4000DataClass
             ' scale alarms etc
             For i = 1 To 8
                 mydummy = astr.ReadBoolean
-                mydummy = astr.ReadSingle <> 0
-                mydummy = astr.ReadSingle <> 0
-                mydummy = astr.ReadSingle <> 0
-                mydummy = astr.ReadSingle <> 0
+                myfloat = astr.ReadSingle
+                myfloat = astr.ReadSingle
+                myfloat = astr.ReadSingle
+                myfloat = astr.ReadSingle
 
             Next i
 
@@ -1147,10 +1147,10 @@ Public Class AMV4000DataClass
                 ' scale alarms etc
                 For i = 1 To 8
                     mydummy = astr.ReadBoolean
-                    mydummy = astr.ReadSingle <> 0
-                    mydummy = astr.ReadSingle <> 0
-                    mydummy = astr.ReadSingle <> 0
-                    mydummy = astr.ReadSingle <> 0
+                    myfloat = astr.ReadSingle
+                    myfloat = astr.ReadSingle
+                    myfloat = astr.ReadSingle
+                    myfloat = astr.ReadSingle
                 Next i
 
 
