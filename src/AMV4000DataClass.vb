@@ -1,7 +1,5 @@
 Imports System.IO
-Imports System.Math
 Imports ChartDirector
-Imports System.ComponentModel
 
 Public Class AMV4000DataClass
 
