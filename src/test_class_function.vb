@@ -384,7 +384,7 @@ Public Class test_class_function
 
         ' When the minimum is above the maximum, focus goes back to the minimum box rather than
         ' this one.
-        If (CInt(txtXAxisMin.Text) > CInt(txtXAxisMax.Text)) Then
+        If IsNumeric(txtXAxisMin.Text) AndAlso (CInt(txtXAxisMin.Text) > CInt(txtXAxisMax.Text)) Then
             MsgBox("X axis can be larger than the block time")
             txtXAxisMin.Focus()
             Exit Sub

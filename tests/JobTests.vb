@@ -232,14 +232,16 @@ Public Class JobTests
                 New Object() {form.TxtBxYIAxisMin, "a", "Y Axis minumum must be numeric"}, _
                 New Object() {form.TxtBxYIAxisMin, "-1001", "Y Axis must be greater than -1000 A"}, _
                 New Object() {form.TxtBxYIAxisMax, "a", "Y Axis minumum must be numeric"}, _
-                New Object() {form.TxtBxYIAxisMax, "1001", "Y axis can only be 1000 A as a maximum"}}
+                New Object() {form.TxtBxYIAxisMax, "1001", "Y axis can only be 1000 A as a maximum"}, _
+                New Object() {form.txtXAxisMin, "a", "X Axis minumum must be numeric", form.txtXAxisMax}}
             For Each c() As Object In cases
                 Dim box As TextBox = CType(c(0), TextBox)
                 Dim good As String = box.Text
                 box.Focus()
                 box.Text = CStr(c(1))
                 Using answers As New DialogAnswerer(form)
-                    form.chkbxInvertV.Focus()
+                    ' The last case moves the focus to the next box, as Tab does
+                    CType(If(c.Length > 3, c(3), form.chkbxInvertV), Control).Focus()
                     Application.DoEvents()
                     Assert.Equal(New String() {CStr(c(2))}, answers.Messages.ToArray())
                 End Using
